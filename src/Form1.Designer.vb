@@ -56,6 +56,7 @@ Partial Class Form1
         Me.chkHotkey = New System.Windows.Forms.CheckBox()
         Me.lblCurrentWP = New System.Windows.Forms.Label()
         Me.btnHelp = New System.Windows.Forms.Button()
+        Me.btnScreenSaver = New System.Windows.Forms.Button()
         Me.btnMinimize = New System.Windows.Forms.Button()
         Me.btnFont = New System.Windows.Forms.Button()
         Me.chkCalendar = New System.Windows.Forms.CheckBox()
@@ -305,6 +306,7 @@ Partial Class Form1
         Me.Panel1.Controls.Add(Me.chkHotkey)
         Me.Panel1.Controls.Add(Me.lblCurrentWP)
         Me.Panel1.Controls.Add(Me.btnHelp)
+        Me.Panel1.Controls.Add(Me.btnScreenSaver)
         Me.Panel1.Controls.Add(Me.btnMinimize)
         Me.Panel1.Controls.Add(Me.btnFont)
         Me.Panel1.Controls.Add(Me.chkCalendar)
@@ -390,6 +392,15 @@ Partial Class Form1
         Me.btnHelp.TabIndex = 26
         Me.btnHelp.Text = "&Help"
         Me.btnHelp.UseVisualStyleBackColor = True
+        '
+        'btnScreenSaver
+        '
+        Me.btnScreenSaver.Location = New System.Drawing.Point(504, 89)
+        Me.btnScreenSaver.Name = "btnScreenSaver"
+        Me.btnScreenSaver.Size = New System.Drawing.Size(75, 23)
+        Me.btnScreenSaver.TabIndex = 30
+        Me.btnScreenSaver.Text = "S&creen Saver"
+        Me.btnScreenSaver.UseVisualStyleBackColor = True
         '
         'btnMinimize
         '
@@ -501,6 +512,7 @@ Partial Class Form1
     Friend WithEvents btnFont As System.Windows.Forms.Button
     Friend WithEvents btnMinimize As System.Windows.Forms.Button
     Friend WithEvents btnHelp As System.Windows.Forms.Button
+    Friend WithEvents btnScreenSaver As System.Windows.Forms.Button
     Friend WithEvents lblCurrentWP As System.Windows.Forms.Label
     Friend WithEvents chkHotkey As System.Windows.Forms.CheckBox
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip

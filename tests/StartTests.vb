@@ -1,0 +1,18 @@
+Imports WindowsApplication1
+
+Public Class StartTests
+    <Fact>
+    Public Sub FirstRunShowsForm1AsTheMainForm()
+        Dim f As Form1 = Desktop.Start()
+
+        Assert.NotNull(f)
+        Assert.True(Ui(Function() f.Visible))
+        Assert.Equal(FormWindowState.Normal, Ui(Function() f.WindowState))
+        Assert.Equal("Total Files: 0", Ui(Function() f.Label1.Text))
+        Assert.Equal("v" & GetType(Form1).Assembly.GetName().Version.ToString(), Ui(Function() f.lblVersion.Text))
+        ' The program ends when its main form closes.
+        Post(Sub() f.Close())
+        Assert.Equal("Save Changes?", Answer("No"))
+        Assert.True(Desktop.Ended())
+    End Sub
+End Class
