@@ -8,6 +8,9 @@ Partial Class Form1
         Try
             If disposing AndAlso components IsNot Nothing Then
                 components.Dispose()
+                ' Mono's NotifyIcon does not join the container; left to its finalizer, it stops
+                ' the program from ending.
+                niBmpZip2013.Dispose()
             End If
         Finally
             MyBase.Dispose(disposing)

@@ -11,8 +11,7 @@ Public Class StartTests
         Assert.Equal("Total Files: 0", Ui(Function() f.Label1.Text))
         Assert.Equal("v" & GetType(Form1).Assembly.GetName().Version.ToString(), Ui(Function() f.lblVersion.Text))
         ' The program ends when its main form closes.
-        Post(Sub() f.Close())
-        Assert.Equal("Save Changes?", Answer("No"))
+        Assert.Equal("Save Changes?", Answer(Sub() f.Close(), "No"))
         Assert.True(Desktop.Ended())
     End Sub
 End Class
