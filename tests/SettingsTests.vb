@@ -1,0 +1,85 @@
+Imports Microsoft.Win32
+Imports WindowsApplication1
+
+Public Class SettingsTests
+    Private Const RunKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
+
+    Private Function Saved(name As String, Optional key As String = SettingsKey) As Object
+        Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(key)
+            Return k.GetValue(name)
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub SaveWritesEverySettingAndTheNextStartRestoresThem()
+        Dim first As String = MakePictures("saved/first", {"a.jpg", "sub/b.jpg"})
+        Dim second As String = MakePictures("saved/second", {"c.jpg", "sub/d.jpg"})
+        Dim f As Form1 = Desktop.Start()
+        AddFolder(first)
+        Ui(Sub() f.chkWPSubs.Checked = False)
+        AddFolder(second)
+        Ui(Sub()
+               f.chkDisplayFilename.Checked = True
+               f.chkCalendar.Checked = True
+               f.NumericUpDown1.Value = 15
+               f.chkAutoChange.Checked = True
+               f.btnSave.PerformClick()
+           End Sub)
+
+        Assert.Equal("Checked", Saved("Display File Name"))
+        Assert.Equal("Checked", Saved("Change wallpaper every n minutes"))
+        Assert.Equal("Unchecked", Saved("Stretch to Fit"))
+        Assert.Equal("Unchecked", Saved("Include Subfolders by default"))
+        Assert.Equal("15", Saved("ChangeInterval"))
+        Assert.Equal({"Tahoma", "8", "True"}, {Saved("CalendarFont"), Saved("CalendarFontSize"), Saved("CalculateBorderColor")})
+        Assert.Equal({2, first, "True", second, "False"}, {"FolderCount", "Folder1", "SubDir1", "Folder2", "SubDir2"}.Select(Function(n) Saved(n, SettingsKey & "\Folders")))
+        ' With nothing unsaved, Exit ends the program at once.
+        Post(Sub() f.btnExit.PerformClick())
+        Assert.True(Ended())
+
+        f = Desktop.Start(firstRun:=False)
+        Assert.True(Ui(Function() f.Visible))
+        Assert.Equal({True, True, False, False}, Ui(Function() {f.chkDisplayFilename.Checked, f.chkCalendar.Checked, f.chkStretch.Checked, f.chkWPSubs.Checked}))
+        Assert.Equal(15D, Ui(Function() f.NumericUpDown1.Value))
+        Assert.Equal(900000, Ui(Function() If(f.WPTimer.Enabled, f.WPTimer.Interval, 0)))
+        Assert.Equal({first & " 2 True", second & " 1 False"}, Ui(Function() f.lvWP.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray()))
+        Assert.Equal("Total Files: 3", Ui(Function() f.Label1.Text))
+        Post(Sub() f.btnExit.PerformClick())
+        Assert.True(Ended())
+    End Sub
+
+    <Fact>
+    Public Sub ExitSavesOnYesEndsOnNoAndStaysOnCancel()
+        Dim f As Form1 = Desktop.Start()
+        Ui(Sub() f.chkCalendar.Checked = True)
+        Assert.Equal("Save Changes?", Answer(Sub() f.btnExit.PerformClick(), "Yes"))
+        Assert.True(Ended())
+        Assert.Equal("Checked", Saved("Calendar"))
+
+        f = Desktop.Start(firstRun:=False)
+        Ui(Sub() f.chkCalendar.Checked = False)
+        Assert.Equal("Save Changes?", Answer(Sub() f.ExitToolStripMenuItem.PerformClick(), "No"))
+        Assert.True(Ended())
+        Assert.Equal("Checked", Saved("Calendar"))
+
+        f = Desktop.Start(firstRun:=False)
+        Ui(Sub() f.chkCalendar.Checked = False)
+        Assert.Equal("Save Changes?", Answer(Sub() f.ExitToolStripMenuItem.PerformClick(), "Cancel"))
+        Assert.True(Ui(Function() f.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub TheBorderColourChoiceIsRestored()
+        Dim f As Form1 = Desktop.Start()
+        Ui(Sub() f.btnSave.PerformClick())
+        f = Desktop.Start(firstRun:=False)
+        Assert.True(Ui(Function() f.rbAverage.Checked))
+
+        Ui(Sub() f.ColorDialog1.Color = Color.FromArgb(10, 20, 30))
+        Answer(Sub() f.rbPick.Checked = True, "OK")
+        Ui(Sub() f.btnSave.PerformClick())
+        f = Desktop.Start(firstRun:=False)
+        Assert.True(Ui(Function() f.rbPick.Checked))
+        Assert.Equal(Color.FromArgb(10, 20, 30).ToArgb(), Ui(Function() f.rbPick.ForeColor.ToArgb()))
+    End Sub
+End Class
