@@ -2,6 +2,8 @@ Imports System.IO
 Imports WindowsApplication1
 
 Public Class FolderTests
+    Inherits DesktopTest
+
     <Fact>
     Public Sub AddingFoldersCountsTheirPicturesWithOrWithoutSubfolders()
         Dim first As String = MakePictures("add/first", {"a.jpg", "b.png", "c.bmp", "sub/d.jpg"})

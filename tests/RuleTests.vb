@@ -2,6 +2,8 @@ Imports System.IO
 Imports WindowsApplication1
 
 Public Class RuleTests
+    Inherits DesktopTest
+
     Private ReadOnly Area As Rectangle = Screen.PrimaryScreen.WorkingArea
     Private ReadOnly Output As String = Path.Combine(Root, "rendered.jpg")
     Private ReadOnly Red As Color = Color.FromArgb(200, 0, 0)

@@ -1,7 +1,10 @@
+Imports System.Reflection
 Imports Microsoft.Win32
 Imports WindowsApplication1
 
 Public Class SettingsTests
+    Inherits DesktopTest
+
     Private Const RunKey As String = "SOFTWARE\Microsoft\Windows\CurrentVersion\Run"
 
     Private Function Saved(name As String, Optional key As String = SettingsKey) As Object
@@ -81,5 +84,50 @@ Public Class SettingsTests
         f = Desktop.Start(firstRun:=False)
         Assert.True(Ui(Function() f.rbPick.Checked))
         Assert.Equal(Color.FromArgb(10, 20, 30).ToArgb(), Ui(Function() f.rbPick.ForeColor.ToArgb()))
+    End Sub
+
+    <Fact>
+    Public Sub RunAtStartupWritesAndRemovesTheRunEntry()
+        Dim f As Form1 = Desktop.Start()
+        Dim name As String = GetType(Form1).Assembly.GetCustomAttribute(Of AssemblyProductAttribute)().Product
+        Ui(Sub() f.chkStartup.Checked = True)
+        ' The program runs inside the test host, whose path Application gives.
+        Assert.Equal(Application.ExecutablePath, Saved(name, RunKey))
+        Ui(Sub() f.chkStartup.Checked = False)
+        Assert.Null(Saved(name, RunKey))
+    End Sub
+
+    <Fact>
+    Public Sub MinimizedStartsInTheTrayOnlyWhenEverySettingWasRead()
+        Dim f As Form1 = Desktop.Start()
+        Ui(Sub() f.chkMinimized.Checked = True)
+        Ui(Sub() f.btnSave.PerformClick())
+
+        f = Desktop.Start(firstRun:=False)
+        Assert.False(Ui(Function() f.Visible))
+
+        Using k As RegistryKey = Registry.CurrentUser.OpenSubKey(SettingsKey, True)
+            k.DeleteValue("Calendar")
+        End Using
+        f = Desktop.Start(firstRun:=False)
+        Assert.True(Ui(Function() f.Visible))
+        ' The missing value counts as a change not yet saved.
+        Assert.Equal("Save Changes?", Answer(Sub() f.btnExit.PerformClick(), "No"))
+    End Sub
+
+    <Fact>
+    Public Sub MinimizeHidesToTheTrayAndTheTrayShowsTheWindowAgain()
+        Dim f As Form1 = Desktop.Start()
+        Ui(Sub() f.btnMinimize.PerformClick())
+        Assert.True(WaitFor(Function() Not Ui(Function() f.Visible)))
+
+        Ui(Sub() f.SettingsToolStripMenuItem.PerformClick())
+        Assert.True(WaitFor(Function() Ui(Function() f.Visible)))
+
+        Ui(Sub() f.btnMinimize.PerformClick())
+        Assert.True(WaitFor(Function() Not Ui(Function() f.Visible)))
+        Raise(f.niBmpZip2013, "OnMouseDoubleClick", New MouseEventArgs(MouseButtons.Left, 2, 0, 0, 0))
+        Assert.True(WaitFor(Function() Ui(Function() f.Visible)))
+        Assert.Equal(FormWindowState.Normal, Ui(Function() f.WindowState))
     End Sub
 End Class

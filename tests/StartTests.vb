@@ -1,6 +1,8 @@
 Imports WindowsApplication1
 
 Public Class StartTests
+    Inherits DesktopTest
+
     <Fact>
     Public Sub FirstRunShowsForm1AsTheMainForm()
         Dim f As Form1 = Desktop.Start()

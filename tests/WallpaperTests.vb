@@ -3,6 +3,8 @@ Imports System.IO
 Imports WindowsApplication1
 
 Public Class WallpaperTests
+    Inherits DesktopTest
+
     Private ReadOnly Screen As Rectangle = System.Windows.Forms.Screen.PrimaryScreen.Bounds
     Private ReadOnly Purple As Color = Color.FromArgb(100, 0, 100)
 

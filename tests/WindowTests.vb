@@ -3,6 +3,8 @@ Imports WindowsApplication1
 Imports Forms = WindowsApplication1.My.MyProject
 
 Public Class WindowTests
+    Inherits DesktopTest
+
     <Fact>
     Public Sub HelpFindsThePageBesideTheProgram()
         Dim f As Form1 = Desktop.Start()
