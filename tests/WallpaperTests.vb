@@ -79,7 +79,7 @@ Public Class WallpaperTests
     End Sub
 
     <Fact>
-    Public Sub TheTrayMenuSetsARandomListedFile()
+    Public Sub TheFirstMinimizeAndTheTrayMenuSetARandomListedFile()
         Dim f As Form1 = Desktop.Start()
         Ui(Sub() f.ChanegWallpaperToolStripMenuItem.PerformClick())
         Assert.False(File.Exists(Wallpaper))
@@ -87,9 +87,13 @@ Public Class WallpaperTests
 
         Dim folder As String = MakePictures("random", {"a.jpg", "b.png", "c.bmp"})
         AddFolder(folder)
+        Ui(Sub() f.btnMinimize.PerformClick())
+        Assert.True(WaitFor(Function() File.Exists(Wallpaper)))
+        Assert.Contains(Ui(Function() f.lblCurrentWP.Text).Substring(19), Directory.GetFiles(folder))
+
+        File.Delete(Wallpaper)
         Ui(Sub() f.ChanegWallpaperToolStripMenuItem.PerformClick())
         Assert.True(File.Exists(Wallpaper))
-        Assert.Contains(Ui(Function() f.lblCurrentWP.Text).Substring(19), Directory.GetFiles(folder))
     End Sub
 
     <Fact>
