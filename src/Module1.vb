@@ -81,6 +81,8 @@ Module Module1
         Try
             Dim DotLoc As Integer
             DotLoc = path.LastIndexOf(".")
+            ' A dot before the last backslash is in a folder name, so "C:\x.y\photo" gives "".
+            If DotLoc < path.LastIndexOf("\") Then DotLoc = -1
             If DotLoc <> -1 Then
                 ' The result keeps the dot, e.g. ".jpg".
                 GetExtensionFromPath = path.Substring(DotLoc)
@@ -102,9 +104,10 @@ Module Module1
     ''' Errors opening or decoding the file reach the caller.
     ''' </summary>
     Public Function StreamImage(ByVal Imgname As String) As Image
-        Dim fs As System.IO.FileStream = New System.IO.FileStream(Imgname, IO.FileMode.Open, System.IO.FileAccess.Read)
+        ' The image reads its stream for as long as it lives, so it gets a copy of the file in
+        ' memory, and the file is closed at once, even when decoding fails.
+        Dim fs As System.IO.MemoryStream = New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Imgname))
         Dim img As Image = Image.FromStream(fs)
-        fs.Close()
         StreamImage = img
     End Function
 
@@ -173,7 +176,8 @@ Module Module1
                 sumBlue += pixelColor.B
             Next
         Next
-        Dim totalPixels As Long = yEnd * (b.Width - xStart)
+        ' The loops round their bounds to whole pixels and take rows 0 to yEnd, yEnd + 1 rows.
+        Dim totalPixels As Long = (CLng(yEnd) + 1) * (b.Width - CLng(xStart))
         Dim avgRed As Integer = Math.Min(sumRed \ totalPixels, 255)
         Dim avgGreen As Integer = Math.Min(sumGreen \ totalPixels, 255)
         Dim avgBlue As Integer = Math.Min(sumBlue \ totalPixels, 255)
@@ -200,6 +204,8 @@ Module Module1
         Dim fileList() As String
 
         For Each item In DirList.Items
+            ' A folder that no longer exists adds no files, and the folders after it are still read.
+            If Not System.IO.Directory.Exists(item.SubItems(0).Text) Then Continue For
             For Each s In FileTypes.Split("|"c)
                 If item.Checked = True Then
                     fileList = System.IO.Directory.GetFiles _

@@ -17,7 +17,10 @@ Public Class frmScreenSaver
             Dim FileWOExt As String = GetFileNameWithoutExtFromPath(FileName)
             Try
                 FileName = Form1.ConvertBitmap2(FileName, myImgConvertedFile, FileWOExt)
+                Dim shown As Image = Me.picboxScreenSaver.Image
                 Me.picboxScreenSaver.Image = StreamImage(myImgConvertedFile)
+                ' The picture shown before is released, so ticks do not pile up bitmaps.
+                If shown IsNot Nothing Then shown.Dispose()
             Catch ex As Exception
                 MsgBox(ex.Message)
             End Try

@@ -49,6 +49,12 @@ Public Class SettingsTests
         Assert.Equal("Total Files: 3", Ui(Function() f.Label1.Text))
         Post(Sub() f.btnExit.PerformClick())
         Assert.True(Ended())
+
+        ' A listed folder that no longer exists counts no files and stays listed; the next still loads.
+        IO.Directory.Delete(first, True)
+        f = Desktop.Start(firstRun:=False)
+        Assert.Equal({first & " 0 True", second & " 1 False"}, Ui(Function() f.lvWP.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray()))
+        Assert.Equal("Total Files: 1", Ui(Function() f.Label1.Text))
     End Sub
 
     <Fact>
@@ -69,6 +75,9 @@ Public Class SettingsTests
         Ui(Sub() f.chkCalendar.Checked = False)
         Assert.Equal("Save Changes?", Answer(Sub() f.ExitToolStripMenuItem.PerformClick(), "Cancel"))
         Assert.True(Ui(Function() f.Visible))
+        ' Closing the window asks the same, and Cancel keeps it open.
+        Assert.Equal("Save Changes?", Answer(Sub() f.Close(), "Cancel"))
+        Assert.True(Ui(Function() f.Visible))
     End Sub
 
     <Fact>
@@ -80,7 +89,8 @@ Public Class SettingsTests
 
         Ui(Sub() f.ColorDialog1.Color = Color.FromArgb(10, 20, 30))
         Answer(Sub() f.rbPick.Checked = True, "OK")
-        Ui(Sub() f.btnSave.PerformClick())
+        ' The picked colour is a change not yet saved.
+        Assert.Equal("Save Changes?", Answer(Sub() f.btnExit.PerformClick(), "Yes"))
         f = Desktop.Start(firstRun:=False)
         Assert.True(Ui(Function() f.rbPick.Checked))
         Assert.Equal(Color.FromArgb(10, 20, 30).ToArgb(), Ui(Function() f.rbPick.ForeColor.ToArgb()))

@@ -121,6 +121,10 @@ Public Class WallpaperTests
             Assert.False(File.Exists(Wallpaper))
             Ui(Sub() f.chkHotkey.Checked = True)
             Assert.True(WaitFor(Function() File.Exists(Wallpaper)))
+            ' Held down, the keys change it once.
+            File.Delete(Wallpaper)
+            Threading.Thread.Sleep(1000)
+            Assert.False(File.Exists(Wallpaper))
         Finally
             Process.Start("xdotool", "keyup ctrl+shift+w").WaitForExit()
         End Try
