@@ -13,6 +13,11 @@ Public Class SettingsTests
         End Using
     End Function
 
+    ''' <summary>Each listed folder as its path, file count and subfolder check.</summary>
+    Private Function Rows(f As Form1) As String()
+        Return Ui(Function() f.lvWP.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray())
+    End Function
+
     <Fact>
     Public Sub SaveWritesEverySettingAndTheNextStartRestoresThem()
         Dim first As String = MakePictures("saved/first", {"a.jpg", "sub/b.jpg"})
@@ -45,7 +50,7 @@ Public Class SettingsTests
         Assert.Equal({True, True, False, False}, Ui(Function() {f.chkDisplayFilename.Checked, f.chkCalendar.Checked, f.chkStretch.Checked, f.chkWPSubs.Checked}))
         Assert.Equal(15D, Ui(Function() f.NumericUpDown1.Value))
         Assert.Equal(900000, Ui(Function() If(f.WPTimer.Enabled, f.WPTimer.Interval, 0)))
-        Assert.Equal({first & " 2 True", second & " 1 False"}, Ui(Function() f.lvWP.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray()))
+        Assert.Equal({first & " 2 True", second & " 1 False"}, Rows(f))
         Assert.Equal("Total Files: 3", Ui(Function() f.Label1.Text))
         Post(Sub() f.btnExit.PerformClick())
         Assert.True(Ended())
@@ -53,7 +58,7 @@ Public Class SettingsTests
         ' A listed folder that no longer exists counts no files and stays listed; the next still loads.
         IO.Directory.Delete(first, True)
         f = Desktop.Start(firstRun:=False)
-        Assert.Equal({first & " 0 True", second & " 1 False"}, Ui(Function() f.lvWP.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.Checked).ToArray()))
+        Assert.Equal({first & " 0 True", second & " 1 False"}, Rows(f))
         Assert.Equal("Total Files: 1", Ui(Function() f.Label1.Text))
     End Sub
 
