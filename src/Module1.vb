@@ -107,8 +107,7 @@ Module Module1
         ' The image reads its stream for as long as it lives, so it gets a copy of the file in
         ' memory, and the file is closed at once, even when decoding fails.
         Dim fs As System.IO.MemoryStream = New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Imgname))
-        Dim img As Image = Image.FromStream(fs)
-        StreamImage = img
+        StreamImage = Image.FromStream(fs)
     End Function
 
     ''' <summary>

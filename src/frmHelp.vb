@@ -4,8 +4,7 @@ Public Class frmHelp
     Private Sub Help_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         Try
             ' GetDirFromPath keeps the trailing backslash, so the file name is appended directly.
-            Dim s = GetDirFromPath(Application.ExecutablePath)
-            HelpFile = s & "KC Wallpaper Manager.htm"
+            HelpFile = GetDirFromPath(Application.ExecutablePath) & "KC Wallpaper Manager.htm"
             If System.IO.File.Exists(HelpFile) Then
                 ' The full path is turned into a file URL for the browser control.
                 WebBrowser1.Navigate("file:///" & HelpFile)
