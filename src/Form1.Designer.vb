@@ -31,7 +31,7 @@ Partial Class Form1
         Me.WPTimer = New System.Windows.Forms.Timer(Me.components)
         Me.niBmpZip2013 = New System.Windows.Forms.NotifyIcon(Me.components)
         Me.ContextMenuStrip1 = New System.Windows.Forms.ContextMenuStrip(Me.components)
-        Me.ChanegWallpaperToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ChangeWallpaperToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SettingsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.HotKeyTimer = New System.Windows.Forms.Timer(Me.components)
@@ -95,15 +95,15 @@ Partial Class Form1
         '
         'ContextMenuStrip1
         '
-        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ChanegWallpaperToolStripMenuItem, Me.SettingsToolStripMenuItem, Me.ExitToolStripMenuItem})
+        Me.ContextMenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ChangeWallpaperToolStripMenuItem, Me.SettingsToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.ContextMenuStrip1.Name = "ContextMenuStrip1"
         Me.ContextMenuStrip1.Size = New System.Drawing.Size(172, 70)
         '
-        'ChanegWallpaperToolStripMenuItem
+        'ChangeWallpaperToolStripMenuItem
         '
-        Me.ChanegWallpaperToolStripMenuItem.Name = "ChanegWallpaperToolStripMenuItem"
-        Me.ChanegWallpaperToolStripMenuItem.Size = New System.Drawing.Size(171, 22)
-        Me.ChanegWallpaperToolStripMenuItem.Text = "Change Wallpaper"
+        Me.ChangeWallpaperToolStripMenuItem.Name = "ChangeWallpaperToolStripMenuItem"
+        Me.ChangeWallpaperToolStripMenuItem.Size = New System.Drawing.Size(171, 22)
+        Me.ChangeWallpaperToolStripMenuItem.Text = "Change Wallpaper"
         '
         'SettingsToolStripMenuItem
         '
@@ -499,7 +499,7 @@ Partial Class Form1
     Friend WithEvents NumericUpDown1 As System.Windows.Forms.NumericUpDown
     Friend WithEvents chkAutoChange As System.Windows.Forms.CheckBox
     Friend WithEvents chkDisplayFilename As System.Windows.Forms.CheckBox
-    Friend WithEvents ChanegWallpaperToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ChangeWallpaperToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lvWP As System.Windows.Forms.ListView
     Friend WithEvents btnSave As System.Windows.Forms.Button

@@ -16,7 +16,7 @@ Public Class frmHelp
 
     End Sub
 
-    Private Sub CloseToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseToolStripMenuItem1.Click
+    Private Sub CloseToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles CloseToolStripMenuItem.Click
         Me.Close()
     End Sub
 

@@ -81,7 +81,7 @@ Public Class WallpaperTests
     <Fact>
     Public Sub TheFirstMinimizeAndTheTrayMenuSetARandomListedFile()
         Dim f As Form1 = Desktop.Start()
-        Ui(Sub() f.ChanegWallpaperToolStripMenuItem.PerformClick())
+        Ui(Sub() f.ChangeWallpaperToolStripMenuItem.PerformClick())
         Assert.False(File.Exists(Wallpaper))
         Assert.Equal("Current Wallpaper: ", Ui(Function() f.lblCurrentWP.Text))
 
@@ -92,7 +92,7 @@ Public Class WallpaperTests
         Assert.Contains(Ui(Function() f.lblCurrentWP.Text).Substring(19), Directory.GetFiles(folder))
 
         File.Delete(Wallpaper)
-        Ui(Sub() f.ChanegWallpaperToolStripMenuItem.PerformClick())
+        Ui(Sub() f.ChangeWallpaperToolStripMenuItem.PerformClick())
         Assert.True(File.Exists(Wallpaper))
     End Sub
 
