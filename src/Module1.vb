@@ -106,8 +106,8 @@ Module Module1
     Public Function StreamImage(ByVal Imgname As String) As Image
         ' The image reads its stream for as long as it lives, so it gets a copy of the file in
         ' memory, and the file is closed at once, even when decoding fails.
-        Dim fs As System.IO.MemoryStream = New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Imgname))
-        StreamImage = Image.FromStream(fs)
+        Dim stream As System.IO.MemoryStream = New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Imgname))
+        StreamImage = Image.FromStream(stream)
     End Function
 
     ''' <summary>
